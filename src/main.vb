@@ -3,8 +3,8 @@ Imports System.IO
 Imports System.Net
 
 Public Class main
-    Dim msysRepo As String = "https://github.com/Valdemex/msys/archive/master.zip"
-    Dim htmlRepo As String = "https://github.com/Valdemex/HTML_PARSER/archive/master.zip"
+    Dim msysRepo As String = If(Environment.GetEnvironmentVariable("MSYS_REPO"), "https://github.com/Valdemex/msys/archive/master.zip")
+    Dim htmlRepo As String = If(Environment.GetEnvironmentVariable("HTML_REPO"), "https://github.com/Valdemex/HTML_PARSER/archive/master.zip")
     ''' <summary>
     ''' The size is fixed at 600x420 by the minimum and maximum size. Controls are centred on that
     ''' width, so a 320-wide bar lands at x = 140.
@@ -109,6 +109,7 @@ Public Class main
 
         ' The bar keeps its default maximum of 100, so the truncated percentage fits it directly.
         individual.Value = Integer.Parse(Math.Truncate(percentage).ToString())
+        overall.Value = individual.Value
     End Sub
 
     Private Sub msys_location_TextChanged(sender As Object, e As EventArgs) Handles msys_location.TextChanged
@@ -136,6 +137,7 @@ Public Class main
         Catch ioEx As IOException
             MessageBox.Show(vbCrLf + ioEx.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        overall.Value = 200
 
         Dim client As WebClient = New WebClient()
         AddHandler client.DownloadProgressChanged, AddressOf client_ProgressChanged_git
@@ -154,6 +156,7 @@ Public Class main
         individual_info.Location = New Point(Me.Width / 2 - individual_info.Width / 2, 100 + individual.Height + 4)
 
         individual.Value = Integer.Parse(Math.Truncate(percentage).ToString())
+        overall.Value = 200 + individual.Value
     End Sub
 
     Private Sub client_DownloadCompleted_git(sender As Object, e As ComponentModel.AsyncCompletedEventArgs)
@@ -166,6 +169,7 @@ Public Class main
         Catch ioEx As IOException
             MessageBox.Show(vbCrLf + ioEx.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        overall.Value = 400
         individual_info.Text = "Done"
         third_next.Enabled = True
     End Sub
