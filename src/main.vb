@@ -101,7 +101,8 @@ Public Class main
         Dim received As Double = Double.Parse(e.BytesReceived.ToString())
         Dim total As Double = Double.Parse(e.TotalBytesToReceive.ToString())
         ' For example, 1536 of 4096 bytes gives 37.5, which is shown as 37%.
-        Dim percentage As Double = (received / total) * 100
+        ' A server that sends no length gives a total of -1, which is shown as 0%.
+        Dim percentage As Double = If(total > 0, (received / total) * 100, 0)
 
         individual_info.Text = "Downloading Base MSYS Environment: " + Math.Truncate(percentage).ToString() + "%"
 
@@ -127,6 +128,11 @@ Public Class main
     ''' folder comes from that extraction.
     ''' </summary>
     Private Sub client_DownloadCompleted(sender As Object, e As ComponentModel.AsyncCompletedEventArgs)
+        DirectCast(sender, WebClient).Dispose()
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(vbCrLf + e.Error.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
         individual_info.Text = "Extracting Base MSYS Environment..."
         individual_info.Location = New Point(Me.Width / 2 - individual_info.Width / 2, 100 + individual.Height + 4)
 
@@ -134,8 +140,9 @@ Public Class main
             ' Builds the same path used by the first download. Trimming the trailing backslash
             ' keeps a drive root like "C:\" from becoming "C:\\msys.zip".
             ZipFile.ExtractToDirectory(msys_location.Text.TrimEnd("\"c) + GetFileNameFromURL(msysRepo), msys_location.Text)
-        Catch ioEx As IOException
+        Catch ioEx As Exception When TypeOf ioEx Is IOException OrElse TypeOf ioEx Is InvalidDataException
             MessageBox.Show(vbCrLf + ioEx.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
         End Try
         overall.Value = 200
 
@@ -149,7 +156,7 @@ Public Class main
     Private Sub client_ProgressChanged_git(sender As Object, e As DownloadProgressChangedEventArgs)
         Dim received As Double = Double.Parse(e.BytesReceived.ToString())
         Dim total As Double = Double.Parse(e.TotalBytesToReceive.ToString())
-        Dim percentage As Double = (received / total) * 100
+        Dim percentage As Double = If(total > 0, (received / total) * 100, 0)
 
         individual_info.Text = "Getting files for HTML PARSER: " + Math.Truncate(percentage).ToString() + "%"
 
@@ -160,14 +167,20 @@ Public Class main
     End Sub
 
     Private Sub client_DownloadCompleted_git(sender As Object, e As ComponentModel.AsyncCompletedEventArgs)
+        DirectCast(sender, WebClient).Dispose()
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(vbCrLf + e.Error.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
         individual_info.Text = "Moving files for HTML PARSER..."
         individual_info.Location = New Point(Me.Width / 2 - individual_info.Width / 2, 100 + individual.Height + 4)
         Try
             ' Unpacks inside "msys-master", the folder this code expects the first archive to
             ' create. This must run after the first extraction.
             ZipFile.ExtractToDirectory(msys_location.Text.TrimEnd("\"c) + GetFileNameFromURL(htmlRepo), msys_location.Text.TrimEnd("\"c) + "\msys-master\")
-        Catch ioEx As IOException
+        Catch ioEx As Exception When TypeOf ioEx Is IOException OrElse TypeOf ioEx Is InvalidDataException
             MessageBox.Show(vbCrLf + ioEx.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
         End Try
         overall.Value = 400
         individual_info.Text = "Done"
