@@ -20,20 +20,18 @@ Public Class MainTests
 
     Private Const Msys As String = "http://127.0.0.1:8124/owner/msys/archive/master.zip"
     Private Const Html As String = "http://127.0.0.1:8124/owner/HTML_PARSER/archive/master.zip"
-    Private Shared ReadOnly host As Thread = StartHost()
     Private Shared ReadOnly errors As New List(Of String)
 
     ' Serves one file in each of the two repos from the stand-in archive host on port 8124.
-    Private Shared Function StartHost() As Thread
+    Shared Sub New()
         Dim root As String = NewFolder()
         Directory.CreateDirectory(Path.Combine(root, "msys"))
         Directory.CreateDirectory(Path.Combine(root, "HTML_PARSER"))
         File.WriteAllText(Path.Combine(root, "msys", "msys.txt"), "msys")
         File.WriteAllText(Path.Combine(root, "HTML_PARSER", "parser.txt"), "parser")
-        Dim started As New Thread(Sub() ArchiveHost.Main({"8124", root})) With {.IsBackground = True}
-        started.Start()
-        Return started
-    End Function
+        Dim host As New Thread(Sub() ArchiveHost.Main({"8124", root})) With {.IsBackground = True}
+        host.Start()
+    End Sub
 
     ' Installs from the two addresses into a new folder until Finish is enabled, or until a second
     ' after an error box; each box is closed and its text kept in errors.
