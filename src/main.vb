@@ -12,7 +12,6 @@ Public Class main
     Private Sub main_Load(sender As Object, e As EventArgs) Handles MyBase.Load 'Initialize and resize the form
         Me.Height = 420
         Me.Width = 600
-        Dim formHeight As Integer = Me.Height
         Dim formWidth As Integer = Me.Width
 
         main_info.Location = New Point(formWidth / 2 - main_info.Width / 2, 200)
@@ -50,10 +49,8 @@ Public Class main
         first_panel.Visible = True
     End Sub
     Private Sub second_browse_Click(sender As Object, e As EventArgs) Handles second_browse.Click
-        Dim result As DialogResult = folder_dia.ShowDialog()
-        If result = Windows.Forms.DialogResult.OK Then
-            Dim filename As String = folder_dia.SelectedPath
-            msys_location.Text = filename
+        If folder_dia.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            msys_location.Text = folder_dia.SelectedPath
         End If
     End Sub
     ''' <summary>
