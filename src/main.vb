@@ -95,8 +95,8 @@ Public Class main
     End Sub
 
     Private Sub client_ProgressChanged(sender As Object, e As DownloadProgressChangedEventArgs)
-        Dim received As Double = Double.Parse(e.BytesReceived.ToString())
-        Dim total As Double = Double.Parse(e.TotalBytesToReceive.ToString())
+        Dim received As Double = e.BytesReceived
+        Dim total As Double = e.TotalBytesToReceive
         ' For example, 1536 of 4096 bytes gives 37.5, which is shown as 37%.
         ' A server that sends no length gives a total of -1, which is shown as 0%.
         Dim percentage As Double = If(total > 0, (received / total) * 100, 0)
@@ -106,7 +106,7 @@ Public Class main
         individual_info.Location = New Point(Me.Width / 2 - individual_info.Width / 2, 100 + individual.Height + 4)
 
         ' The bar keeps its default maximum of 100, so the truncated percentage fits it directly.
-        individual.Value = Integer.Parse(Math.Truncate(percentage).ToString())
+        individual.Value = CInt(Math.Truncate(percentage))
         overall.Value = individual.Value
     End Sub
 
@@ -151,15 +151,15 @@ Public Class main
         client.DownloadFileAsync(New Uri(htmlRepo), msys_location.Text.TrimEnd("\"c) + GetFileNameFromURL(htmlRepo))
     End Sub
     Private Sub client_ProgressChanged_git(sender As Object, e As DownloadProgressChangedEventArgs)
-        Dim received As Double = Double.Parse(e.BytesReceived.ToString())
-        Dim total As Double = Double.Parse(e.TotalBytesToReceive.ToString())
+        Dim received As Double = e.BytesReceived
+        Dim total As Double = e.TotalBytesToReceive
         Dim percentage As Double = If(total > 0, (received / total) * 100, 0)
 
         individual_info.Text = "Getting files for HTML PARSER: " + Math.Truncate(percentage).ToString() + "%"
 
         individual_info.Location = New Point(Me.Width / 2 - individual_info.Width / 2, 100 + individual.Height + 4)
 
-        individual.Value = Integer.Parse(Math.Truncate(percentage).ToString())
+        individual.Value = CInt(Math.Truncate(percentage))
         overall.Value = 200 + individual.Value
     End Sub
 
