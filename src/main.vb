@@ -179,7 +179,7 @@ Public Class main
             MessageBox.Show(vbCrLf + ioEx.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return
         End Try
-        overall.Value = 400
+        overall.Value = overall.Maximum
         individual_info.Text = "Done"
         third_next.Enabled = True
     End Sub
